@@ -3,11 +3,10 @@ Namespace Cylaza.Mediware.CAS.SqlDataLayer
     ''' <summary>A patient's insurance credit and discount limit.</summary>
     Public Class NSPatientSearchDAL
 
-        ''' <summary>The insurance credit limit of the admission with that insurance company, and the credit given:
-        ''' the amounts after discount of the visits not cancelled that were charged to the scheme.</summary>
+        ''' <summary>The insurance credit limit of the admission with that insurance company, and the credit given: what its visits took.</summary>
         Public Function GetPatientCreditLimt(ipNo As String, customerCode As String) As DataTable
-            Return SqlHelper.GetDataTable("SELECT i.INN_SLNO, i.INN_CREDITLIMIT AS CREDIT_LIMIT, (SELECT COALESCE(sum(v.PVN_RATE - v.PVN_DISCAMT), 0) FROM PATVISIT v " &
-                "WHERE v.IPC_IPNO = i.IPC_IPNO AND v.PVC_SCHEME = 'Y' AND v.PVC_CANCEL IS NULL) AS CREDIT_GIVEN FROM IPINSURANCE i WHERE i.IPC_IPNO = @p0 AND (@p1 = '' OR i.CUC_CODE = @p1)",
+            Return SqlHelper.GetDataTable("SELECT i.INN_SLNO, i.INN_CREDITLIMIT AS CREDIT_LIMIT, (SELECT COALESCE(sum(" & ServiceEntryDAL.VisitCredit & "), 0) FROM PATVISIT v " &
+                "WHERE v.IPC_IPNO = i.IPC_IPNO) AS CREDIT_GIVEN FROM IPINSURANCE i WHERE i.IPC_IPNO = @p0 AND (@p1 = '' OR i.CUC_CODE = @p1)",
                 ipNo, If(customerCode, ""))
         End Function
 
