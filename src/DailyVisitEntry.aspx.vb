@@ -970,9 +970,9 @@ Partial Class NS_DailyVisitEntry
                         End If
                     Else
                         oGenFn.RunScript(Me, "$('#txtDiscountAuth').removeClass('Mandatory');", False)
-                        oGenFn.RunScript(Me, "$('#txtDiscountAuth').Attr('disabled', 'disabled');", False)
+                        oGenFn.RunScript(Me, "$('#txtDiscountAuth').attr('disabled', 'disabled');", False)
                         oGenFn.RunScript(Me, "$('#txtDisCateg').addClass('Mandatory');", False)
-                        oGenFn.RunScript(Me, "$('#txtDisCateg').Attr('disabled', 'disabled');", False)
+                        oGenFn.RunScript(Me, "$('#txtDisCateg').attr('disabled', 'disabled');", False)
                         hdnDiscAuthCode.Value = ""
                         txtDiscountAuth.Value = ""
                         hdnCategCode.Value = ""

@@ -36,12 +36,13 @@ Namespace Cylaza.Mediware.CAS.SqlDataLayer
             End Using
         End Function
 
-        ''' <summary>Marks a visit cancelled; with crLimitPatientNo its discount goes back to that patient's limit.</summary>
+        ''' <summary>Marks a visit cancelled; with crLimitPatientNo its discount goes back to that patient's limit.
+        ''' The page hands the doctor fee and remark escaped for a SQL literal: bound as parameters, they are stored as typed.</summary>
         Public Sub CancelVisit(outlet As String, visitSlNo As String, patientNo As String, drFee As String, remark As String, crLimitPatientNo As String)
             Using con = SqlHelper.Open(), tran = con.BeginTransaction()
                 If crLimitPatientNo <> "" Then ReleaseDiscount(con, tran, visitSlNo)
                 SqlHelper.Command(con, "UPDATE PATVISIT SET PVC_CANCEL = 'C', PVD_CANCELDATE = localtimestamp, PVC_CANCELOUTLET = @p1, PVC_CANCELFEE = @p3, PVC_CANCELREMARK = @p4 " &
-                    "WHERE PVN_SLNO = CAST(@p0 AS integer) AND PTC_PTNO = @p2 AND PVC_CANCEL IS NULL", {visitSlNo, outlet, patientNo, drFee, remark}, tran).ExecuteNonQuery()
+                    "WHERE PVN_SLNO = CAST(@p0 AS integer) AND PTC_PTNO = @p2 AND PVC_CANCEL IS NULL", {visitSlNo, outlet, patientNo, drFee.Replace("''", "'"), remark.Replace("''", "'")}, tran).ExecuteNonQuery()
                 tran.Commit()
             End Using
         End Sub

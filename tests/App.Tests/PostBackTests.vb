@@ -99,6 +99,15 @@ Public Class PostBackTests
         page.Post("btSave")
         Assert.Contains("UserMsgBox('Insurance credit limit 2000.00 exceeded", page.Html)
         Assert.Equal("ContinueSave", page.Fields("hdnActionState"))
+        ' No, as the view answers it: the action is dropped and btnCreditLimit takes the visit off the scheme.
+        page.Fields("hdnActionState") = ""
+        page.Post("btnCreditLimit")
+        Assert.False(page.Fields.ContainsKey("chkbox_optscheme"))
+        Assert.Equal({"false", "2500.00"}, {page.Fields("IfInsured"), page.Fields("txtamount")})
+        Assert.Equal("Insurance credit limit 2000.00 used 0.00", page.Text("lblcopaybasedon"))
+        Assert.Equal(0, VisitCount("IP0001"))
+        page.Fields("chkbox_optscheme") = "30"
+        page.Post("btSave")
         page.Post("MsgButton")
         Assert.Contains("$('#btSave').trigger('click');", page.Html)
         page.Fields("chkbox_optscheme") = "30"
@@ -165,8 +174,9 @@ Public Class PostBackTests
         page.Post(RowButton("imgDelete"), imageButton:=True)
         Assert.Contains("UserMsgBox('Do you want to cancel this entry ?','Cancel Operation')", page.Html)
         Assert.Equal("CancelMasterEntry", page.Fields("hdnActionState"))
-        page.Fields("txtCancelRem") = "entered for the wrong patient"
+        page.Fields("txtCancelRem") = "Entered twice, doctor's note"
         page.Post("MsgButton")
+        Assert.Equal("Entered twice, doctor's note", SqlHelper.ExecuteScalar("SELECT PVC_CANCELREMARK FROM PATVISIT"))
         Assert.Contains("ShowError('Info','Visit Cancelled Succesfully')", page.Html)
         Assert.Contains("Cancelled", page.Html)
         Assert.Equal("", RowButton("imgEdit"))
@@ -191,7 +201,7 @@ Public Class PostBackTests
     End Sub
 
     <Fact>
-    Public Sub ViewButtonDummyCreditLimitAndDiscButtonDoTheirParts()
+    Public Sub ViewButtonDummyAndDiscButtonDoTheirParts()
         page.Open(Insured)
         page.Post("ViewButton")
         Assert.Contains("$('#VisitListHolder').show();", page.Html)
@@ -201,9 +211,6 @@ Public Class PostBackTests
         page.Fields("HidDocCode") = "" : page.Fields("txtDocName") = "" : page.Fields("hidVisitCode") = "V02"
         page.Post("btnDummy")
         Assert.Equal({"D01", "Ravi Kumar"}, {page.Fields("HidDocCode"), page.Fields("txtDocName")})
-
-        page.Post("btnCreditLimit")
-        Assert.Equal("Insurance credit limit 2000.00 used 0.00", page.Text("lblcopaybasedon"))
 
         page.Fields("HidDocCode") = "D02" : page.Fields("txtDocName") = "Meera Nair"
         page.Post("DiscButton")
