@@ -352,7 +352,7 @@ Partial Class NS_DailyVisitEntry
                     CreditLimtMsg.Visible = False
                     oGenFn.RunScript(Me, "$('#CreditLimtMsg').html('');", False)
                     DiscountLimitwithPNo = objNsSearch.GetAvailableDIscountBalance(HidCrLmtPntNo.Value)
-                    If DiscountLimitwithPNo <> "Nothing" AndAlso DiscountLimitwithPNo <> "0" Then
+                    If DiscountLimitwithPNo <> Nothing AndAlso DiscountLimitwithPNo <> "0" Then
                         CreditLimtMsg.Visible = True
                         CreditLimtMsg.InnerHtml = ""
                         CreditLimtMsg.InnerHtml = DiscountLimitwithPNo
@@ -374,6 +374,7 @@ Partial Class NS_DailyVisitEntry
             End If
 
         Catch ex As Exception
+            oGenFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             SaveVisitEntry = False
         End Try
 
@@ -1285,6 +1286,8 @@ Partial Class NS_DailyVisitEntry
             sXml = dsDocCharge.GetXml()
 
         Catch ex As Exception
+            Dim oGenFn As New GenFunction
+            oGenFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             sXml = Nothing
         End Try
         Return sXml
@@ -1339,7 +1342,7 @@ Partial Class NS_DailyVisitEntry
         CheckconsultfeeExist = result
     End Function
 
-    <WebMethod()> _
+    <WebMethod(EnableSession:=True)> _
     Public Shared Function Save(ByVal paramData As Dictionary(Of String, String)) As String
         Dim InsertCode As String = ""
         Dim objIPVisitBLL As InPatientVisitBLL
@@ -1363,8 +1366,8 @@ Partial Class NS_DailyVisitEntry
             oDto.VisitEntryStatus = paramData("VisitEntryStatus")
             oDto.InPatientNo = paramData("InPatientNo")
             oDto.PatientCode = paramData("PatientCode")
-            oDto.OutletCode = paramData("OutletCode")
-            oDto.UserCode = paramData("UserCode")
+            oDto.OutletCode = HttpContext.Current.Session("OutletCode")
+            oDto.UserCode = HttpContext.Current.Session("UserCode")
             oDto.BedCode = paramData("BedCode")
             oDto.VisitCode = paramData("VisitCode")
             oDto.DoctorCode = paramData("DoctorCode")
@@ -1404,7 +1407,7 @@ Partial Class NS_DailyVisitEntry
                     Dim objNsSearch As New NSPatientSearchBLL
                     Dim DiscountLimitwithPNo As String = ""
                     DiscountLimitwithPNo = objNsSearch.GetAvailableDIscountBalance(paramData("CreditLmtPatientCode"))
-                    If DiscountLimitwithPNo <> "Nothing" AndAlso DiscountLimitwithPNo <> "0" Then
+                    If DiscountLimitwithPNo <> Nothing AndAlso DiscountLimitwithPNo <> "0" Then
                         If paramData("state") = "Insert" Then
                             disccheck = New NSPatientSearchDAL().PatientWiseDiscCheck(paramData("CreditLmtPatientCode"), 0, oDto.DiscountAmount)
                         ElseIf paramData("state") = "Edit" Then

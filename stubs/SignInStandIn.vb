@@ -10,7 +10,7 @@ Namespace Stubs
         Implements IHttpModule
 
         Public Sub Init(app As HttpApplication) Implements IHttpModule.Init
-            AddHandler app.PostAcquireRequestState, AddressOf FillSession
+            AddHandler app.AcquireRequestState, AddressOf FillSession
         End Sub
 
         Private Sub FillSession(sender As Object, e As EventArgs)

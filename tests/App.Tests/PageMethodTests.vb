@@ -58,8 +58,11 @@ Public Class PageMethodTests
     End Function
 
     <Fact>
-    Public Sub SaveInsertsAndEditsAVisitAndRefusesADiscountOverTheLimit()
-        Assert.Equal("Data saved Successfully", CallMethod("Save", SaveArgs("Insert", "300", "30")))
+    Public Sub SaveInsertsAndEditsAVisitUnderTheSessionsUserAndRefusesADiscountOverTheLimit()
+        Dim first = SaveArgs("Insert", "300", "30")
+        first.paramData("UserCode") = "U02" : first.paramData("OutletCode") = "OT02"
+        Assert.Equal("Data saved Successfully", CallMethod("Save", first))
+        Assert.Equal("U01 OT01", SqlHelper.ExecuteScalar("SELECT USC_CODE || ' ' || OTC_CODE FROM PATVISIT"))
         Dim row = New InPatientVisitBLL().GetPatientVisitList("IP0002").Rows(0)
         Assert.Equal({"Review Visit", "270.000"}, {row("VisitDesc"), row("NETAMOUNT").ToString})
         Assert.Equal("Data saved Successfully", CallMethod("Save", SaveArgs("Edit", "400", "40", row("VisitSlNo").ToString, "30")))
