@@ -472,17 +472,17 @@ Partial Class NS_DailyVisitEntry
             oDto = objIPVisitBLL.getVisitDetails(oDto1)
             hdnDrFee.Value = "(" & oDto.DoctorName & ")" & "  " & oDto.VisitRate
             If oDto.InsurSlNo = "" Then
-                Dim stDisClass As String = ""
+                Dim disccheck As String = ""
                 If HidCrLmtPntNo.Value <> "" And oDto.DiscountAmount <> 0 And CreditLimtMsg.InnerHtml <> "" Then
-                    stDisClass = New NSPatientSearchDAL().PatientWiseDiscCheck(HidCrLmtPntNo.Value, oDto.DiscountAmount, 0)
-                    If stDisClass = "-1" Then
+                    disccheck = New NSPatientSearchDAL().PatientWiseDiscCheck(HidCrLmtPntNo.Value, oDto.DiscountAmount, 0)
+                    If disccheck = "-1" Then
                         ActRes = "Discount Limit has Already Reached for the Patient"
                         Return ActRes
-                    ElseIf stDisClass = "-2" Then
+                    ElseIf disccheck = "-2" Then
                         ActRes = "Discount Limit Date is less than Current Date"
                         Return ActRes
-                    ElseIf stDisClass <> 0 Then
-                        ActRes = "Given Discount is not within the Limit, Maximum Discount Limit is:" & stDisClass & ""
+                    ElseIf disccheck <> 0 Then
+                        ActRes = "Given Discount is not within the Limit, Maximum Discount Limit is:" & disccheck & ""
                         Return ActRes
                     Else
                         objIPVisitBLL.CancelPatientVisit(Session("OutletCode").ToString(), hdnDbSlno.Value, Request.QueryString("Pt_No").ToString(), hdnDrFee.Value.Replace("'", "''"), txtCancelRem.Value.Replace("'", "''"), HidCrLmtPntNo.Value)
@@ -524,7 +524,7 @@ Partial Class NS_DailyVisitEntry
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim ocommon As New GenFunction
         Dim dt As New DataTable
-        Dim objobBll As New ObservationNotesBLL
+        Dim objOB As New ObservationNotesBLL
         Dim objnursebll As New NurseStationBLL
         If hdnTaxMode.Value = "N" Then
             ocommon.RunScript(Me, "$('.vat').hide();", False)
@@ -549,7 +549,7 @@ Partial Class NS_DailyVisitEntry
             DisplayVisitList()
             hdnpagestate.Value = "Insert"
             hidPrevVsCode.Value = ""
-            dt = objobBll.GetDoctorList(Request("DoCode"))
+            dt = objOB.GetDoctorList(Request("DoCode"))
             If dt.Rows.Count > 0 Then
                 HidDocCode.Value = Request("DoCode")
                 txtDocName.Value = dt.Rows(0).Item("DOC_NAME").ToString
@@ -714,7 +714,7 @@ Partial Class NS_DailyVisitEntry
                 Exit Sub
             End If
 
-            Dim objNSBLL As New InPatientVisitBLL
+            Dim objIPVisitBLL As New InPatientVisitBLL
             Dim actionState, sRetVal As String
             Dim sdt As DateTime
             actionState = "0"
@@ -729,7 +729,7 @@ Partial Class NS_DailyVisitEntry
                 If hdnpagestate.Value <> "Edit" Then
                     If divLbl_IpNo.InnerText <> "" And HidDocCode.Value.Trim <> "" Then
                         Dim dt1 As DataTable
-                        dt1 = objNSBLL.CheckDuplicateEntry(divLbl_IpNo.InnerText, HidDocCode.Value.Trim, hidVisitCode.Value, sdate)
+                        dt1 = objIPVisitBLL.CheckDuplicateEntry(divLbl_IpNo.InnerText, HidDocCode.Value.Trim, hidVisitCode.Value, sdate)
                         If dt1.Rows.Count > 0 Then
                             actionState = "1"
                         Else
@@ -743,11 +743,11 @@ Partial Class NS_DailyVisitEntry
                 End If
             End If
             If hdnvisitconsult.Value.Trim = "Y" And actionState = "0" Then
-                sRetVal = objNSBLL.DoctorGroupCheck(divLbl_IpNo.InnerText, HidDocCode.Value.Trim)
+                sRetVal = objIPVisitBLL.DoctorGroupCheck(divLbl_IpNo.InnerText, HidDocCode.Value.Trim)
                 If sRetVal = "N" Then
                     If divLbl_pId.InnerText <> "" And HidDocCode.Value.Trim <> "" Then
                         Dim dt1 As DataTable
-                        dt1 = objNSBLL.CheckActFeeData(divLbl_pId.InnerText, HidDocCode.Value.Trim)
+                        dt1 = objIPVisitBLL.CheckActFeeData(divLbl_pId.InnerText, HidDocCode.Value.Trim)
                         If dt1.Rows.Count > 0 Then
                             actionState = "1"
                         Else
@@ -1632,10 +1632,10 @@ Partial Class NS_DailyVisitEntry
         dtDoc = New DataTable
         Dim doCode As String = Request("DoCode").ToString()
 
-        Dim sIPNo As String = hidVisitCode.Value
+        Dim sVisitCode As String = hidVisitCode.Value
 
         Try
-            dt = objDoctorBLL.LoadDailyVisitAdmitDoc(doCode, sIPNo)
+            dt = objDoctorBLL.LoadDailyVisitAdmitDoc(doCode, sVisitCode)
             If dt.Rows.Count > 0 Then
                 HidDocCode.Value = Request("DoCode")
                 dtDoc = objOB.GetDoctorList(Request("DoCode"))
