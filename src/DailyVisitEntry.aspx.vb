@@ -101,7 +101,6 @@ Partial Class NS_DailyVisitEntry
         Try
             Dim dt As DataTable
             Dim oGenFn As New GenFunction
-            Dim objNSBLL As New InPatientVisitBLL
             Dim objIPBLL As New InPatientBLL
             Dim dtInsScheme As New DataTable
             Dim newInssflag As Integer
@@ -136,7 +135,7 @@ Partial Class NS_DailyVisitEntry
             End If
 
             Dim oIPIssueToPatientsBLL As New IPIssuetoPatientsBLL
-            dt = oIPIssueToPatientsBLL.GetIsuranceDataDetails((Request.QueryString("IpNo").ToString))
+            dt = oIPIssueToPatientsBLL.GetIsuranceDataDetails(Request.QueryString("IpNo").ToString)
 
             If (dt IsNot Nothing) Then
 
@@ -163,10 +162,10 @@ Partial Class NS_DailyVisitEntry
                 dtPatientCredit = objNsSearch.GetPatientCreditLimt(Request.QueryString("IpNo").ToString, hidCuCode.Value)
                 If dtPatientCredit.Rows.Count > 0 Then
                     If (dtPatientCredit.Rows(0).Item("CREDIT_LIMIT")) > 0 Then
-                        lblCreditLimt.InnerText = "Insurance Maximum Limit: " & dtPatientCredit.Rows(0).Item("CREDIT_LIMIT") & ""
+                        lblCreditLimt.InnerText = "Insurance Maximum Limit: " & dtPatientCredit.Rows(0).Item("CREDIT_LIMIT")
                         If (dtPatientCredit.Rows(0).Item("CREDIT_GIVEN")) > 0 Then
                             Dim CreditRemaining As Double = Convert.ToDouble(dtPatientCredit.Rows(0).Item("CREDIT_LIMIT")) - Convert.ToDouble(dtPatientCredit.Rows(0).Item("CREDIT_GIVEN"))
-                            lblCreditLimtBal.InnerText = "Remaining: " & CreditRemaining & ""
+                            lblCreditLimtBal.InnerText = "Remaining: " & CreditRemaining
                         End If
 
                     End If
@@ -284,7 +283,7 @@ Partial Class NS_DailyVisitEntry
                         sCheck = "Discount Limit Date is less than Current Date"
                         Return sCheck
                     ElseIf disccheck <> discamt Then
-                        sCheck = "Given Discount is not within the Limit, Maximum Discount Limit is:" & disccheck & ""
+                        sCheck = "Given Discount is not within the Limit, Maximum Discount Limit is:" & disccheck
                         Return sCheck
                     End If
                 End If
@@ -369,13 +368,13 @@ Partial Class NS_DailyVisitEntry
                 SaveVisitEntry = "Error While Save"
                 Return SaveVisitEntry
             Else
-                SaveVisitEntry = "" & ActRes & ""
+                SaveVisitEntry = ActRes
                 Return SaveVisitEntry
             End If
 
         Catch ex As Exception
             oGenFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
-            SaveVisitEntry = False
+            SaveVisitEntry = "False"
         End Try
 
     End Function
@@ -429,7 +428,6 @@ Partial Class NS_DailyVisitEntry
     Private Sub DisplayVisitList()
         Dim objIPVisitBLL As InPatientVisitBLL
         Dim vTable As DataTable
-        Dim sb As New System.Text.StringBuilder
         Dim Ocommon As New GenFunction
         objIPVisitBLL = New InPatientVisitBLL
         vTable = objIPVisitBLL.GetPatientVisitList(Request.QueryString("IpNo"))
@@ -445,7 +443,6 @@ Partial Class NS_DailyVisitEntry
     Private Sub DisplayVisitListLoad()
         Dim objIPVisitBLL As InPatientVisitBLL
         Dim vTable As DataTable
-        Dim sb As New System.Text.StringBuilder
         Dim Ocommon As New GenFunction
         objIPVisitBLL = New InPatientVisitBLL
         vTable = objIPVisitBLL.GetPatientVisitList(Request.QueryString("IpNo"))
@@ -482,7 +479,7 @@ Partial Class NS_DailyVisitEntry
                         ActRes = "Discount Limit Date is less than Current Date"
                         Return ActRes
                     ElseIf disccheck <> 0 Then
-                        ActRes = "Given Discount is not within the Limit, Maximum Discount Limit is:" & disccheck & ""
+                        ActRes = "Given Discount is not within the Limit, Maximum Discount Limit is:" & disccheck
                         Return ActRes
                     Else
                         objIPVisitBLL.CancelPatientVisit(Session("OutletCode").ToString(), hdnDbSlno.Value, Request.QueryString("Pt_No").ToString(), hdnDrFee.Value.Replace("'", "''"), txtCancelRem.Value.Replace("'", "''"), HidCrLmtPntNo.Value)
@@ -590,8 +587,6 @@ Partial Class NS_DailyVisitEntry
                 End If
             End If
             oGenFn.RunScript(Me, " setInsureTag()", False)
-            Dim strCopay As String
-            strCopay = ""
             If hdnpagestate.Value = "Edit" Then
                 Dim dtAdmitDetails As DataTable
                 Dim objIPConsultBLL As IPConsultBLL
@@ -762,12 +757,9 @@ Partial Class NS_DailyVisitEntry
 
                 Dim objService As ServiceEntryBLL
                 objService = New ServiceEntryBLL
-                Dim dtPrevLimit As New DataTable
 
                 Dim ClimtIPGiven As String = ""
                 Dim LDiscount As Double = 0.0
-                Dim CLDiscount As Double = 0.0
-                Dim CrLimtPrev As Double = 0
                 Dim PrevVisitSlNo As String = ""
                 Dim PrevAmount As Double = 0.0
 
@@ -1092,7 +1084,6 @@ Partial Class NS_DailyVisitEntry
     End Sub
 
     Protected Sub ViewButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewButton.Click
-        Dim oGenFn As New GenFunction
         Dim objOB As New ObservationNotesBLL
         Dim dt As New DataTable
         If Request("EditRightsDisBill") = "N" Or Request("DisViewOnly") = "Y" Then
@@ -1196,7 +1187,7 @@ Partial Class NS_DailyVisitEntry
                     Else
                         newRow("pkCode") = ""
                         newRow("pkApplicable") = "N"
-                        newRow("balanceQty ") = ""
+                        newRow("balanceQty") = ""
                         newRow("rate") = ""
                     End If
                 Else
@@ -1420,7 +1411,7 @@ Partial Class NS_DailyVisitEntry
                             sCheck = "Discount Limit Date is less than Current Date"
                             Return sCheck
                         ElseIf disccheck <> oDto.DiscountAmount Then
-                            sCheck = "Given Discount is not within the Limit, Maximum Discount Limit is:" & disccheck & ""
+                            sCheck = "Given Discount is not within the Limit, Maximum Discount Limit is:" & disccheck
                             Return sCheck
                         End If
 
@@ -1478,7 +1469,7 @@ Partial Class NS_DailyVisitEntry
                 Save = "Error While Save"
                 Return Save
             Else
-                Save = "" & InsertCode & ""
+                Save = InsertCode
                 Return Save
             End If
 
@@ -1542,10 +1533,10 @@ Partial Class NS_DailyVisitEntry
                 balanceQty = ""
                 Rate = ""
             End If
-            oMdDic.Add("pkapplicable", pkApplicable.ToString())
-            oMdDic.Add("balanceQty", balanceQty.ToString())
-            oMdDic.Add("rate", Rate.ToString())
-            oMdDic.Add("pk", pkcode.ToString())
+            oMdDic.Add("pkapplicable", pkApplicable)
+            oMdDic.Add("balanceQty", balanceQty)
+            oMdDic.Add("rate", Rate)
+            oMdDic.Add("pk", pkcode)
 
 
         Catch ex As Exception
